@@ -1,7 +1,9 @@
 Imports System.IO.Ports
+Imports System.Reflection
 Imports Xunit
 
-' Drives Form1 through its controls, as the program joins them, on an Xvfb display.
+' Drives Form1 through its controls, as the program joins them, on an Xvfb display, with the
+' device stand-in on /dev/ttyUSB0 and a unit of another kind on /dev/ttyUSB1 (run.sh test).
 Public Class Form1Tests
     Implements IDisposable
 
@@ -19,6 +21,62 @@ Public Class Form1Tests
     Private Function Boxes() As CheckBox()
         Return {form.CheckBox1, form.CheckBox2, form.CheckBox3, form.CheckBox4, form.CheckBox5, form.CheckBox6}
     End Function
+
+    Private Sub Pick(port As String)
+        form.portComboBox.SelectedItem = port
+    End Sub
+
+    ' Picks the port, chooses SM, checks the boxes and presses Start with the interval at 15 s.
+    Private Sub Measure(port As String, ParamArray checked As CheckBox())
+        Pick(port)
+        form.RadioButton1.Checked = True
+        For Each box As CheckBox In checked
+            box.Checked = True
+        Next
+        form.TextBox2.Text = "15"
+        form.Button2.PerformClick()
+    End Sub
+
+    Private Shared Function Rows(table As TextBox) As Integer
+        Return table.Lines.Count(Function(line) line <> "")
+    End Function
+
+    ' Lets the form's timer run until the condition holds or the seconds have passed.
+    Private Shared Function Within(seconds As Integer, condition As Func(Of Boolean)) As Boolean
+        Dim deadline As Date = Date.Now.AddSeconds(seconds)
+        Do Until condition() OrElse Date.Now > deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+        Return condition()
+    End Function
+
+    ' Runs the action while a timer hands each dialog that it opens to answer.
+    Private Sub WhileDialogs(action As Action, answer As Action(Of Form))
+        Using timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       For Each dialog As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                           If dialog IsNot form AndAlso dialog.Visible Then answer(dialog)
+                                       Next
+                                   End Sub
+            timer.Start()
+            action()
+        End Using
+    End Sub
+
+    ' Presses the button on each message box that the action opens, and returns their texts.
+    Private Function Answer(button As String, action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        WhileDialogs(action, Sub(dialog)
+                                 texts.Add(CStr(dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)))
+                                 Press(dialog, button)
+                             End Sub)
+        Return texts
+    End Function
+
+    Private Shared Sub Press(dialog As Form, button As String)
+        dialog.Controls.OfType(Of Button)().First(Function(control) control.Text = button).PerformClick()
+    End Sub
 
     <Fact>
     Public Sub StartListsThePortsAndLocksAllButThePortChoice()
@@ -61,5 +119,56 @@ Public Class Form1Tests
         Next
         Assert.False(form.Button2.Enabled Or form.TextBox2.Enabled)
         Assert.Equal(893, form.Width)
+    End Sub
+
+    <Fact>
+    Public Sub PickingAPortShowsTheDeviceNameAndUnlocksSmAndMm()
+        Pick("/dev/ttyUSB0")
+        Assert.Equal("OPM device stand-in", form.Label1.Text)
+        Assert.False(form.portComboBox.Enabled)
+        Assert.True(form.RadioButton1.Enabled And form.RadioButton2.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub StartPutsEachCheckedWavelengthsReadingInItsTable()
+        Measure("/dev/ttyUSB0", form.CheckBox1, form.CheckBox3)
+        Assert.Matches("^\d+\.\d+\. .+\t1310\t-3,70\r\n$", form.TextBox1.Text)
+        Assert.Matches("^\d+\.\d+\. .+\t1550\t-3,40\r\n$", form.TextBox3.Text)
+    End Sub
+
+    <Fact>
+    Public Sub StartRefusesAnIntervalUnder15Seconds()
+        form.RadioButton1.Checked = True
+        form.CheckBox1.Checked = True
+        form.TextBox2.Text = "5"
+        Assert.Equal({"min 15 sec"}, Answer("OK", AddressOf form.Button2.PerformClick))
+        Assert.Equal("15", form.TextBox2.Text)
+        Assert.Equal("", form.TextBox1.Text)
+    End Sub
+
+    <Fact>
+    Public Sub StartOnAUnitOfAnotherKindReportsBothUnitsAndWritesNoRow()
+        Dim messages As List(Of String) = Answer("OK", Sub() Measure("/dev/ttyUSB1", form.CheckBox1))
+        Assert.Equal({"NOT COMPATIBLE LS UNIT CONNECTED", "NOT COMPATIBLE PM UNIT CONNECTED"}, messages)
+        Assert.Equal("", form.TextBox1.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TheTimerRepeatsTheRoundUntilThePortIsClosed()
+        Measure("/dev/ttyUSB0", form.CheckBox1)
+        Assert.True(Within(20, Function() Rows(form.TextBox1) = 2))
+        form.Button1.PerformClick()
+        Assert.Equal({"check connections.."}, Answer("OK", Sub() Within(20, Function() Not form.Timer1.Enabled)))
+        Assert.True(form.portComboBox.Enabled)
+        Assert.Contains("/dev/ttyUSB0", form.portComboBox.Items.Cast(Of String)())
+        Assert.False(form.Button2.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub StopEndsTheRoundsAndUnlocksStart()
+        Measure("/dev/ttyUSB0", form.CheckBox1)
+        form.Button3.PerformClick()
+        Assert.True(form.Button2.Enabled And form.TextBox2.Enabled)
+        Assert.False(Within(17, Function() Rows(form.TextBox1) > 1))
     End Sub
 End Class
