@@ -44,6 +44,7 @@ Public Class Form1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         portComboBox.Items.Clear()
+        portComboBox.Text = ""
         ' Open throws on a port that is already open, so the port is closed before a new one can
         ' be selected.
         SerialPort1.Close()

@@ -171,4 +171,45 @@ Public Class Form1Tests
         Assert.True(form.Button2.Enabled And form.TextBox2.Enabled)
         Assert.False(Within(17, Function() Rows(form.TextBox1) > 1))
     End Sub
+
+    <Fact>
+    Public Sub RefreshPortsClosesThePortSoThatItCanBePickedAgain()
+        Pick("/dev/ttyUSB0")
+        form.Button1.PerformClick()
+        Assert.Equal("No device connected", form.Label1.Text)
+        Assert.True(form.portComboBox.Enabled)
+        Assert.Equal("", form.portComboBox.Text)
+        Pick("/dev/ttyUSB0")
+        Assert.Equal("OPM device stand-in", form.Label1.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SaveWritesTheTableToAFileNamedForItsWavelength()
+        Dim opened As Boolean = False
+        WhileDialogs(AddressOf form.Button6.PerformClick, Sub(dialog)
+                                                              opened = True
+                                                              Press(dialog, "Cancel")
+                                                          End Sub)
+        Assert.False(opened)
+        Measure("/dev/ttyUSB0", form.CheckBox1, form.CheckBox3)
+        Dim preset As String = Nothing
+        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".txt")
+        WhileDialogs(AddressOf form.Button6.PerformClick, Sub(dialog)
+                                                              preset = form.SaveFileDialog1.FileName
+                                                              dialog.Controls.OfType(Of ComboBox)().First(Function(box) box.Text = preset).Text = saved
+                                                              Press(dialog, "Save")
+                                                          End Sub)
+        Assert.StartsWith("1550nm ", preset)
+        Assert.Equal(form.TextBox3.Text, IO.File.ReadAllText(saved))
+        IO.File.Delete(saved)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteClearsTheTableOnlyWhenAnsweredYes()
+        form.TextBox1.Text = "row"
+        Assert.Equal({"Delete content?"}, Answer("No", AddressOf form.Button5.PerformClick))
+        Assert.Equal("row", form.TextBox1.Text)
+        Answer("Yes", AddressOf form.Button5.PerformClick)
+        Assert.Equal("", form.TextBox1.Text)
+    End Sub
 End Class
