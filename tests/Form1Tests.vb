@@ -64,7 +64,8 @@ Public Class Form1Tests
         End Using
     End Sub
 
-    ' Presses the button on each message box that the action opens, and returns their texts.
+    ' Presses the button on each message box that the action opens, and returns their texts (Mono's
+    ' message box keeps its text in the field msgbox_text).
     Private Function Answer(button As String, action As Action) As List(Of String)
         Dim texts As New List(Of String)
         WhileDialogs(action, Sub(dialog)
