@@ -75,7 +75,7 @@ Public Class Form1
         ' Each checked wavelength spends about 2.5 s in fixed sleeps (300 ms in pmsetlam, 1600 ms
         ' in lssetlam, 600 ms in onewave), so four take about 10 s and fit within the 15 s
         ' minimum.
-        If CLng(TextBox2.Text) < 15 Then
+        If Not IsNumeric(TextBox2.Text) OrElse CLng(TextBox2.Text) < 15 Then
             MessageBox.Show("min 15 sec")
             TextBox2.Focus()
             TextBox2.Text = 15

@@ -138,12 +138,14 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub StartRefusesAnIntervalUnder15Seconds()
+    Public Sub StartRefusesAnIntervalUnder15SecondsOrNotANumber()
         form.RadioButton1.Checked = True
         form.CheckBox1.Checked = True
-        form.TextBox2.Text = "5"
-        Assert.Equal({"min 15 sec"}, Answer("OK", AddressOf form.Button2.PerformClick))
-        Assert.Equal("15", form.TextBox2.Text)
+        For Each interval As String In {"5", ""}
+            form.TextBox2.Text = interval
+            Assert.Equal({"min 15 sec"}, Answer("OK", AddressOf form.Button2.PerformClick))
+            Assert.Equal("15", form.TextBox2.Text)
+        Next
         Assert.Equal("", form.TextBox1.Text)
     End Sub
 
