@@ -348,7 +348,7 @@ Public Class Form1
             lambda = lambda.Substring(0, 4)
         Catch ex As Exception
         End Try
-        If lambda <> pmlambda Then
+        If Val(lambda) <> pmlambda Then
             Do
                 Try
                     SerialPort1.Write("1")
@@ -366,10 +366,10 @@ Public Class Form1
                 Catch ex As Exception
                 End Try
                 cntr = cntr + 1
-            Loop Until lambda = pmlambda Or cntr = 10
+            Loop Until Val(lambda) = pmlambda Or cntr = 10
         End If
         ' Ten tries without a match stop the timer and cancel the rest of the run.
-        If cntr = 10 Then
+        If Val(lambda) <> pmlambda Then
             Timer1.Stop()
             MessageBox.Show("NOT COMPATIBLE PM UNIT CONNECTED")
             allok = False

@@ -3,7 +3,8 @@ Imports System.Reflection
 Imports Xunit
 
 ' Drives Form1 through its controls, as the program joins them, on an Xvfb display, with the
-' device stand-in on /dev/ttyUSB0 and a unit of another kind on /dev/ttyUSB1 (run.sh test).
+' device stand-in on /dev/ttyUSB0 and units of other kinds on /dev/ttyUSB1 and /dev/ttyUSB2
+' (run.sh test).
 Public Class Form1Tests
     Implements IDisposable
 
@@ -149,9 +150,12 @@ Public Class Form1Tests
         Assert.Equal("", form.TextBox1.Text)
     End Sub
 
-    <Fact>
-    Public Sub StartOnAUnitOfAnotherKindReportsBothUnitsAndWritesNoRow()
-        Dim messages As List(Of String) = Answer("OK", Sub() Measure("/dev/ttyUSB1", form.CheckBox1))
+    ' /dev/ttyUSB1 answers a wrong number, /dev/ttyUSB2 no reading at all.
+    <Theory>
+    <InlineData("/dev/ttyUSB1")>
+    <InlineData("/dev/ttyUSB2")>
+    Public Sub StartOnAUnitOfAnotherKindReportsBothUnitsAndWritesNoRow(port As String)
+        Dim messages As List(Of String) = Answer("OK", Sub() Measure(port, form.CheckBox1))
         Assert.Equal({"NOT COMPATIBLE LS UNIT CONNECTED", "NOT COMPATIBLE PM UNIT CONNECTED"}, messages)
         Assert.Equal("", form.TextBox1.Text)
     End Sub
