@@ -4,8 +4,8 @@ Public Class Form1
     Dim myPort As Array
     Dim returnList As String
     ''' <summary>
-    ''' Index of the next table to fill, 1 to 4. onerun resets it and onewave advances it only after
-    ''' appending a row, so a wavelength's table is its position among the checked boxes.
+    ''' Index of the next table to fill, 1 to 4. onerun resets it and onewave advances it for each
+    ''' wavelength, row or no row, so a wavelength's table is its position among the checked boxes.
     ''' </summary>
     Dim tabulka As Integer = 1
     Dim btn2clc As Boolean
@@ -147,7 +147,7 @@ Public Class Form1
                 Application.DoEvents()
                 line = SerialPort1.ReadExisting
                 ' Only the first four characters of the "l" reply are kept as the wavelength
-                ' column. A shorter reply throws and no row is written.
+                ' column. A shorter reply throws and its table is left without a row.
                 line = line.Substring(0, 4)
                 SerialPort1.Write("v")
                 System.Threading.Thread.Sleep(300)
@@ -176,10 +176,9 @@ Public Class Form1
                 ElseIf tabulka = 4 Then
                     TextBox5.AppendText(meas)
                 End If
-
-                tabulka = tabulka + 1
             Catch
             End Try
+            tabulka = tabulka + 1
         End If
 
 

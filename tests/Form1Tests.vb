@@ -76,6 +76,19 @@ Public Class Form1Tests
         Return texts
     End Function
 
+    ' Runs the action, and the step once at the first point where the round it starts lets
+    ' events be handled (the DoEvents in onewave, after "l" is sent).
+    Private Shared Sub InTheRound(action As Action, stepInRound As Action)
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       timer.Stop()
+                                       stepInRound()
+                                   End Sub
+            timer.Start()
+            action()
+        End Using
+    End Sub
+
     Private Shared Sub Press(dialog As Form, button As String)
         dialog.Controls.OfType(Of Button)().First(Function(control) control.Text = button).PerformClick()
     End Sub
@@ -136,6 +149,11 @@ Public Class Form1Tests
         Measure("/dev/ttyUSB0", form.CheckBox1, form.CheckBox3)
         Assert.Matches("^\d+\.\d+\. .+\t1310\t-3,70\r\n$", form.TextBox1.Text)
         Assert.Matches("^\d+\.\d+\. .+\t1550\t-3,40\r\n$", form.TextBox3.Text)
+        ' A reply cut short loses its row, and the next wavelength still goes into its own table.
+        form.Button3.PerformClick()
+        InTheRound(AddressOf form.Button2.PerformClick, Sub() form.SerialPort1.Read(New Char(2) {}, 0, 3))
+        Assert.Equal(1, Rows(form.TextBox1))
+        Assert.Equal(2, Rows(form.TextBox3))
     End Sub
 
     <Fact>
