@@ -8,6 +8,10 @@ Public Class Form1
     ''' wavelength, row or no row, so a wavelength's table is its position among the checked boxes.
     ''' </summary>
     Dim tabulka As Integer = 1
+    ''' <summary>
+    ''' Set while onerun runs, so a Start or tick handled in its DoEvents starts no second run.
+    ''' </summary>
+    Dim inrun As Boolean
     Dim btn2clc As Boolean
     Dim mode As String
     Dim chckd As Integer = 0
@@ -94,6 +98,8 @@ Public Class Form1
     End Sub
 
     Private Sub onerun()
+        If inrun Then Exit Sub
+        inrun = True
         tabulka = 1
 
         ' Boxes are visited in this fixed order, and getname counts them in the same order so
@@ -131,6 +137,7 @@ Public Class Form1
             Call onewave()
         End If
 
+        inrun = False
     End Sub
 
     'allok is checked here as well because onerun() calls onewave for every wavelength

@@ -191,7 +191,14 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub StopEndsTheRoundsAndUnlocksStart()
-        Measure("/dev/ttyUSB0", form.CheckBox1)
+        ' Stop and Start pressed while a round runs start no second round inside it.
+        Assert.Empty(Answer("OK", Sub() InTheRound(Sub() Measure("/dev/ttyUSB0", form.CheckBox1, form.CheckBox3),
+                                                   Sub()
+                                                       form.Button3.PerformClick()
+                                                       form.Button2.PerformClick()
+                                                   End Sub)))
+        Assert.Matches("^\d+\.\d+\. .+\t1310\t-3,70\r\n$", form.TextBox1.Text)
+        Assert.Matches("^\d+\.\d+\. .+\t1550\t-3,40\r\n$", form.TextBox3.Text)
         form.Button3.PerformClick()
         Assert.True(form.Button2.Enabled And form.TextBox2.Enabled)
         Assert.False(Within(17, Function() Rows(form.TextBox1) > 1))
