@@ -162,18 +162,7 @@ Public Class Form1
                 meas = SerialPort1.ReadExisting.Trim
                 ' Row layout is day.month. time, tab, wavelength, tab, then the reading with its
                 ' decimal point turned into a comma.
-                Dim cas2zobraz As String() = New String(9) {}
-                cas2zobraz(0) = CStr(Date.Today.Day)
-                cas2zobraz(1) = "."
-                cas2zobraz(2) = CStr(Date.Today.Month)
-                cas2zobraz(3) = ". "
-                cas2zobraz(4) = TimeOfDay
-                cas2zobraz(5) = vbTab
-                cas2zobraz(6) = line
-                cas2zobraz(7) = vbTab
-                cas2zobraz(8) = meas.Replace(".", ",")
-                cas2zobraz(9) = vbCrLf
-                meas = String.Concat(cas2zobraz)
+                meas = Date.Today.Day & "." & Date.Today.Month & ". " & TimeOfDay & vbTab & line & vbTab & meas.Replace(".", ",") & vbCrLf
                 If tabulka = 1 Then
                     TextBox1.AppendText(meas)
                 ElseIf tabulka = 2 Then
